@@ -31,7 +31,7 @@ Public Class Form1
         If CheckFile = True Then
             OldSay()
         Else
-            OldSay()
+            NewSay()
         End If
         txtSay.Focus()
     End Sub
