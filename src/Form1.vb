@@ -75,7 +75,7 @@ Public Class Form1
             txtChatRoom.ScrollToCaret()
             txtSay.Focus()
         Catch ex As Exception
-            GrabMessageFile()
+            ' The view stays as it is; the next tick reads the log again.
         End Try
     End Sub
 
@@ -84,26 +84,26 @@ Public Class Form1
     Public Sub OldSay()
         Dim MyMessage = txtSay.Text
         Try
-            Dim theFile As IO.StreamWriter = IO.File.AppendText("Log.dat")
-            ' Each message is one line in the form "name: message".
-            theFile.WriteLine(UserName & ": " & MyMessage)
-            theFile.Close()
+            Using theFile As IO.StreamWriter = IO.File.AppendText("Log.dat")
+                ' Each message is one line in the form "name: message".
+                theFile.WriteLine(UserName & ": " & MyMessage)
+            End Using
             txtSay.Clear()
         Catch ex As Exception
-            OldSay()
+            If MsgBox(ex.Message, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then OldSay()
         End Try
     End Sub
 
     Public Sub NewSay()
         Dim MyMessage = txtSay.Text
         Try
-            Dim theFile As IO.StreamWriter = IO.File.CreateText("Log.dat")
-            theFile.WriteLine("Error: Log.dat missing. Creating new file.")
-            theFile.WriteLine(UserName & ": " & MyMessage)
-            theFile.Close()
+            Using theFile As IO.StreamWriter = IO.File.CreateText("Log.dat")
+                theFile.WriteLine("Error: Log.dat missing. Creating new file.")
+                theFile.WriteLine(UserName & ": " & MyMessage)
+            End Using
             txtSay.Clear()
         Catch ex As Exception
-            NewSay()
+            If MsgBox(ex.Message, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then NewSay()
         End Try
     End Sub
 
@@ -111,21 +111,21 @@ Public Class Form1
         Try
             ' CreateText creates the file, or empties it if another user created it after the
             ' existence check.
-            Dim theFile As IO.StreamWriter = IO.File.CreateText("Log.dat")
-            theFile.WriteLine(UserName & " " & "has joined the room.")
-            theFile.Close()
+            Using theFile As IO.StreamWriter = IO.File.CreateText("Log.dat")
+                theFile.WriteLine(UserName & " " & "has joined the room.")
+            End Using
         Catch ex As Exception
-            JoinNewRoom()
+            If MsgBox(ex.Message, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then JoinNewRoom()
         End Try
     End Sub
 
     Public Sub JoinOldRoom()
         Try
-            Dim theFile As IO.StreamWriter = IO.File.AppendText("Log.dat")
-            theFile.WriteLine(UserName & " " & "has joined the room.")
-            theFile.Close()
+            Using theFile As IO.StreamWriter = IO.File.AppendText("Log.dat")
+                theFile.WriteLine(UserName & " " & "has joined the room.")
+            End Using
         Catch ex As Exception
-            JoinOldRoom()
+            If MsgBox(ex.Message, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then JoinOldRoom()
         End Try
     End Sub
 
@@ -137,11 +137,11 @@ Public Class Form1
         Try
             ' CreateText truncates the shared log, so every user's view is left with just this one
             ' line.
-            Dim theFile As IO.StreamWriter = IO.File.CreateText("Log.dat")
-            theFile.WriteLine(UserName & " has cleared the chat log.")
-            theFile.Close()
+            Using theFile As IO.StreamWriter = IO.File.CreateText("Log.dat")
+                theFile.WriteLine(UserName & " has cleared the chat log.")
+            End Using
         Catch ex As Exception
-            ClearChatLog()
+            If MsgBox(ex.Message, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then ClearChatLog()
         End Try
         txtSay.Focus()
     End Sub
@@ -158,11 +158,12 @@ Public Class Form1
 
         Try
             MyMessage = IO.File.ReadAllText("Log.dat")
-            Dim theFile As IO.StreamWriter = IO.File.CreateText(UserProfilePath & "ChatLog.txt")
-            theFile.WriteLine(MyMessage)
-            theFile.Close()
+            Using theFile As IO.StreamWriter = IO.File.CreateText(UserProfilePath & "ChatLog.txt")
+                theFile.WriteLine(MyMessage)
+            End Using
         Catch ex As Exception
-            SaveChatLog()
+            If MsgBox(ex.Message, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then SaveChatLog()
+            Exit Sub
         End Try
 
         MsgBox("A copy of the chat log was saved to your desktop. " & "ChatLog.txt")
@@ -181,11 +182,11 @@ Public Class Form1
 
     Public Sub PublishNewName(ByVal oldusername As String)
         Try
-            Dim theFile As IO.StreamWriter = IO.File.AppendText("Log.dat")
-            theFile.WriteLine(oldusername & " " & "is now known as " & UserName & ".")
-            theFile.Close()
+            Using theFile As IO.StreamWriter = IO.File.AppendText("Log.dat")
+                theFile.WriteLine(oldusername & " " & "is now known as " & UserName & ".")
+            End Using
         Catch ex As Exception
-            PublishNewName(oldusername)
+            If MsgBox(ex.Message, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then PublishNewName(oldusername)
         End Try
 
     End Sub
@@ -196,14 +197,14 @@ Public Class Form1
 
     Public Sub QuitChatRoom()
         Try
-            Dim theFile As IO.StreamWriter = IO.File.AppendText("Log.dat")
-            theFile.WriteLine(UserName & " " & "has left the chat room.")
-            theFile.Close()
+            Using theFile As IO.StreamWriter = IO.File.AppendText("Log.dat")
+                theFile.WriteLine(UserName & " " & "has left the chat room.")
+            End Using
         Catch ex As Exception
-            QuitChatRoom()
+            If MsgBox(ex.Message, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then QuitChatRoom()
         End Try
 
-        ' The leave line is written before the form closes.
+        ' The leave line is written, or given up on with Cancel, before the form closes.
         Close()
 
     End Sub

@@ -9,6 +9,7 @@ Public Class ChatRoomTests
     Private ReadOnly Room As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly Pending As New Queue(Of String)
     Private ReadOnly Answered As New HashSet(Of Form)
+    Private Shared ReadOnly Cancel As String = Nothing
     Private WithEvents User As New Timer With {.Interval = 50, .Enabled = True}
 
     Public Sub New()
@@ -74,6 +75,11 @@ Public Class ChatRoomTests
         commands.DropDownItems.Cast(Of ToolStripItem)().Single(Function(item) item.Text = command).PerformClick()
     End Sub
 
+    ''' <summary>Another member's open handle on the log, which lets no one else read or write it.</summary>
+    Private Shared Function HoldLog() As FileStream
+        Return New FileStream("Log.dat", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+    End Function
+
     Private Shared Function LogLines() As String()
         Return File.ReadAllLines("Log.dat")
     End Function
@@ -103,7 +109,14 @@ Public Class ChatRoomTests
         Dim enter = Message.Create(sayBox.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
         sayBox.WindowTarget.OnMessage(enter)
         Assert.Equal("", sayBox.Text)
-        Assert.Equal({"alice has joined the room.", "alice: hello", "alice: again"}, LogLines())
+        ' While the log is held, saying shows the failure and keeps the text; Cancel gives up on it.
+        Using HoldLog()
+            WillAnswer(Cancel)
+            Say(chat, "held")
+        End Using
+        Assert.Empty(Pending)
+        Say(chat, sayBox.Text)
+        Assert.Equal({"alice has joined the room.", "alice: hello", "alice: again", "alice: held"}, LogLines())
     End Sub
 
     <Fact>
@@ -111,6 +124,9 @@ Public Class ChatRoomTests
         Dim chat = Join("alice")
         Dim view = CType(chat.Controls("txtChatRoom"), TextBox)
         File.AppendAllText("Log.dat", "bob: hi" & Environment.NewLine)
+        Using HoldLog()
+            chat.GetNewMessages()
+        End Using
         WaitFor(Function() view.Text = File.ReadAllText("Log.dat"))
         Assert.Equal(view.Text.Length, view.SelectionStart)
     End Sub
@@ -129,15 +145,26 @@ Public Class ChatRoomTests
     Public Sub ClearingLeavesOnlyTheClearLine()
         Dim chat = Join("alice")
         Say(chat, "hello")
+        Using HoldLog()
+            WillAnswer(Cancel)
+            Choose(chat, "Clear Chat Log")
+        End Using
+        Assert.Empty(Pending)
         Choose(chat, "Clear Chat Log")
         Assert.Equal({"alice has cleared the chat log."}, LogLines())
     End Sub
 
     <Fact>
     Public Sub SavingCopiesTheLogToTheDesktopAndSaysSo()
-        Dim profile = Directory.CreateDirectory(Path.Combine(Room, "profile", "desktop")).Parent.FullName
+        Dim profile = Path.Combine(Room, "profile")
         Environment.SetEnvironmentVariable("userprofile", profile)
         Dim chat = Join("alice")
+        ' With no desktop folder the failure is shown, and Cancel leaves no claim of success: the OK stays unused.
+        WillAnswer(Cancel, "")
+        Choose(chat, "Save Chat Log")
+        Assert.Single(Pending)
+        Pending.Clear()
+        Directory.CreateDirectory(Path.Combine(profile, "desktop"))
         WillAnswer("")
         Choose(chat, "Save Chat Log")
         Assert.Empty(Pending)
