@@ -57,7 +57,7 @@ Public Class Form1
     Public Sub GetUsername()
         UserName = InputBox("Please enter your chat room user name.", "TattleChat 1.0")
         ' InputBox also returns an empty string on Cancel, so Cancel asks again.
-        If Username = "" Then GetUsername()
+        If UserName = "" Then GetUsername()
     End Sub
 
     Private Sub txtSay_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSay.KeyDown
