@@ -13,22 +13,20 @@ Public Class Form1
     ''' text.
     ''' </summary>
     Public Sub GetNewMessages()
-        Dim CheckFile As Boolean = DoesFileExist()
-        If CheckFile = False Then
+        If Not DoesFileExist() Then
             txtChatRoom.Text = "ERROR: Chat log missing. Say something."
         Else
             GrabMessageFile()
         End If
     End Sub
-    Public Function DoesFileExist()
+    Public Function DoesFileExist() As Boolean
         ' The path is relative, so it resolves against the process's current working directory.
         ' Users share one log only when each one starts in the same folder.
         Return IO.File.Exists("Log.dat")
     End Function
 
     Public Sub SayIt()
-        Dim CheckFile As Boolean = DoesFileExist()
-        If CheckFile = True Then
+        If DoesFileExist() Then
             OldSay()
         Else
             NewSay()
@@ -45,8 +43,7 @@ Public Class Form1
     End Sub
 
     Public Sub JoinRoom()
-        Dim checkFile As Boolean = DoesFileExist()
-        If checkFile = False Then
+        If Not DoesFileExist() Then
             JoinNewRoom()
         Else
             JoinOldRoom()
