@@ -148,15 +148,15 @@ Public Class Form1
     End Sub
 
     Public Sub SaveChatLog()
-        Dim MyMessage As String
+        Dim ChatLogText As String
 
         Dim UserProfilePath As String = System.Environment.GetEnvironmentVariable("userprofile")
         UserProfilePath = UserProfilePath + "\desktop\"
 
         Try
-            MyMessage = IO.File.ReadAllText("Log.dat")
+            ChatLogText = IO.File.ReadAllText("Log.dat")
             Using theFile As IO.StreamWriter = IO.File.CreateText(UserProfilePath & "ChatLog.txt")
-                theFile.WriteLine(MyMessage)
+                theFile.WriteLine(ChatLogText)
             End Using
         Catch ex As Exception
             If MsgBox(ex.Message, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then SaveChatLog()
